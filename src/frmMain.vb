@@ -26,9 +26,9 @@ Public Class frmMain
             LoginInfo.Database = txtDBName.Text
             LoginInfo.UseTrustedConnection = chkUseTrusted.Checked
             If optDBv2000.Checked = True Then
-                LoginInfo.DatabaseType = TCDataHelper.eDataBaseType.SQLv2000
+                LoginInfo.DatabaseType = TCDataHelper.eDataBaseType.SQLServer2000
             ElseIf optDBv2008.Checked = True Then
-                LoginInfo.DatabaseType = TCDataHelper.eDataBaseType.SQLv2008
+                LoginInfo.DatabaseType = TCDataHelper.eDataBaseType.SQLServer2008
             End If
             Return LoginInfo
 
@@ -40,10 +40,10 @@ Public Class frmMain
     Private Sub btnConnect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnConnect.Click
         Try
 
-            ' Replaces data's login with the fields on this form. Every later count, read and
-            ' delete on data uses it.
-            data.LoginInfo = GetDataLogin()
-            Dim bSuccesful As Boolean = data.TestConnection()
+            ' Tests the fields on this form on a login of their own, so data keeps the source login.
+            Dim newData As New TCDataHelper
+            newData.LoginInfo = GetDataLogin()
+            Dim bSuccesful As Boolean = newData.TestConnection()
 
             If bSuccesful = True Then
                 MessageBox.Show("Connection succeeded.", "Data Connection", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -60,7 +60,7 @@ Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Builds the archive database from teracash.sql in the startup folder. If the file is not
+    ''' Builds the archive database from TeraCash.sql in the startup folder. If the file is not
     ''' there, nothing happens.
     ''' </summary>
     Private Sub btnCreateDatabase_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCreateDatabase.Click
@@ -68,7 +68,7 @@ Public Class frmMain
         Try
             Me.Cursor = Cursors.AppStarting
 
-            Dim sFile As String = System.IO.Path.Combine(Application.StartupPath, "teracash.sql")
+            Dim sFile As String = System.IO.Path.Combine(Application.StartupPath, "TeraCash.sql")
             If System.IO.File.Exists(sFile) = True Then
 
                 ' Create Database
@@ -82,6 +82,7 @@ Public Class frmMain
                 newData.CommandTimeOut = 60
                 Dim oFileReader As New System.IO.StreamReader(sFile)
                 Dim sData As String = oFileReader.ReadToEnd()
+                oFileReader.Close()
                 ' The script names its database [TeraCash], so every bracketed reference is
                 ' renamed to the typed database name.
                 sData = sData.Replace("[TeraCash]", "[" & txtDBName.Text & "]")
@@ -279,7 +280,7 @@ Public Class frmMain
                     ' Load Invoice
                     Dim oInv As New TCInvoiceBase.Invoice(data)
                     Dim newInvoice As TCInvoiceBase.Invoice = Nothing
-                    Dim newLocation As Location = Nothing
+                    Dim newLocation As New Location(data)
                     Dim newDetails() As TCInvoiceBase.InvoiceDetail = Nothing
                     oInv.DataConnection = data
                     oInv = oInv.GetInvoice(CType(ds.Tables(0).Rows(i).Item("UID"), String))
@@ -335,7 +336,7 @@ Public Class frmMain
                     ' Load Customer
                     Dim oCust As New Customer(data)
                     Dim newCustomer As Customer = Nothing
-                    Dim newBank As Bank = Nothing, newCompany As Company = Nothing, newNotes() As CustomerNotes = Nothing
+                    Dim newBank As New Bank(data), newCompany As New Company(data), newNotes() As CustomerNotes = Nothing
                     oCust.DataConnection = data
                     oCust = oCust.GetCustomer(CType(ds.Tables(0).Rows(i).Item("CustomerID"), String))
                     newCustomer = oCust
@@ -412,7 +413,7 @@ Public Class frmMain
 
             If chkCustBanks.Checked = True Then
                 ' ARCHIVE CUSTOMER BANKS TABLE
-                sSQL = "SELECT * FROM CustBanks WHERE TransDate < '" & dtArchiveDate.Value & " 00:00:00 AM'"
+                sSQL = "SELECT * FROM CustBanks WHERE LastUsed < '" & dtArchiveDate.Value & " 00:00:00 AM'"
                 sTable = "Customer Bank"
                 ds = data.ExecuteDataset(data.GetConnectionString, sSQL)
 
@@ -431,7 +432,7 @@ Public Class frmMain
                     ' Load Customer Bank
                     Dim oCustBank As New CustomerBanks(data)
                     Dim newCustomerBank As CustomerBanks = Nothing
-                    Dim newBank As Bank = Nothing, newCompany As Company = Nothing, newCust As Customer = Nothing, newNotes() As CustomerNotes = Nothing
+                    Dim newBank As New Bank(data), newCompany As New Company(data), newCust As New Customer(data), newNotes() As CustomerNotes = Nothing
                     oCustBank.DataConnection = data
                     oCustBank = oCustBank.GetCustomerBank(CType(ds.Tables(0).Rows(i).Item("UID"), String))
                     newCustomerBank = oCustBank
@@ -469,7 +470,7 @@ Public Class frmMain
 
             If chkCheckRecords.Checked = True Then
                 ' ARCHIVE CHECK RECORDS TABLE
-                sSQL = "SELECT * FROM CheckRecords WHERE LastUsed < '" & dtArchiveDate.Value & " 00:00:00 AM'"
+                sSQL = "SELECT * FROM CheckRecords WHERE CheckDate < '" & dtArchiveDate.Value & " 00:00:00 AM'"
                 sTable = "Check History"
                 ds = data.ExecuteDataset(data.GetConnectionString, sSQL)
 
@@ -488,7 +489,7 @@ Public Class frmMain
                     ' Load Check Record
                     Dim oCheq As New CheckRecord(data)
                     Dim newCheck As CheckRecord = Nothing
-                    Dim newLocation As Location = Nothing
+                    Dim newLocation As New Location(data)
                     oCheq.DataConnection = data
                     oCheq = oCheq.GetCheckRecord(CType(ds.Tables(0).Rows(i).Item("UID"), String))
                     newCheck = oCheq

@@ -13,6 +13,12 @@ Module modGlobal
     ''' are deleted from there.
     ''' </summary>
     Public CommonDataPath As String = Application.StartupPath
+    ''' <summary>
+    ''' Asks for the source database first; the archive window opens only after a connection.
+    ''' </summary>
+    Public Sub Main()
+        If New frmDataConnect().ShowDialog() = DialogResult.OK Then Application.Run(New frmMain)
+    End Sub
     Public Function ServiceCodeVerified() As Boolean
         Dim Message As String = "The following action requires authorization Please call us at (555) 010-0199 to complete this action"
         Return ServiceCodeVerified(Message)
