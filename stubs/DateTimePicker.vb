@@ -18,7 +18,7 @@ Namespace VisualHint.SmartFieldPackEditor.DateTimePack
                 Return MyBase.Text
             End Get
             Set(ByVal value As String)
-                If value = "" Then MyBase.Text = value Else Me.Value = CDate(value)
+                Me.Value = CDate(value)
             End Set
         End Property
 
