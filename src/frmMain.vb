@@ -444,14 +444,14 @@ Public Class frmMain
                     Dim bError As Boolean = False
                     If IsNothing(newCustomerBank) Then bError = True Else newCustomerBank.DataConnection = newData
                     newBank.DataConnection = newData
-                    newCompany.DataConnection = newData
-                    newCust.DataConnection = newData
+                    If IsNothing(newCompany) = False Then newCompany.DataConnection = newData
+                    If IsNothing(newCust) = False Then newCust.DataConnection = newData
 
                     If bError = False Then
                         If IsNothing(newCustomerBank.GetCustomerBank(newCustomerBank.UID)) = True Then newCustomerBank.AddNew(True)
                         If IsNothing(newBank.GetBank(newBank.UID)) = True Then newBank.AddNew(True)
-                        If IsNothing(newCompany.GetCompany(newCompany.UID)) = True Then newCompany.AddNew(True)
-                        If IsNothing(newCust.GetCustomer(newCust.UID)) = True Then newCust.AddNew(True)
+                        If IsNothing(newCompany) = False AndAlso IsNothing(newCompany.GetCompany(newCompany.UID)) = True Then newCompany.AddNew(True)
+                        If IsNothing(newCust) = False AndAlso IsNothing(newCust.GetCustomer(newCust.UID)) = True Then newCust.AddNew(True)
 
                         If IsNothing(newNotes) = False Then
                             For x As Integer = 0 To newNotes.GetUpperBound(0)

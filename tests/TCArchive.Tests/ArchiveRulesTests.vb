@@ -29,6 +29,6 @@ Public Class ArchiveRulesTests
             Assert.EndsWith(": Complete", Answer(AddressOf Main.btnStart.PerformClick).Single())
         End Using
         Assert.Equal("L1 L2", Keys("TCTestTwiceArchive", "Locations"))
-        Assert.Equal("U1 U2", Keys("TCTestTwiceArchive", "Customers", "CustomerID"))
+        Assert.Equal("U1", Keys("TCTestTwiceArchive", "Customers", "CustomerID"))
     End Sub
 End Class

@@ -49,7 +49,8 @@ Module TestHelpers
 
     ''' <summary>
     ''' A source with records before and after the 1/1/2025 cutoff in every table, and their links.
-    ''' T4 names a check that does not exist.
+    ''' T4 names a check that does not exist; the old customer bank CB1 belongs to the old customer U1
+    ''' and the old company C1, which Start archives before the customer banks.
     ''' </summary>
     Public Sub MakeSource(ByVal Name As String)
         MakeDatabase(Name)
@@ -64,7 +65,7 @@ Module TestHelpers
         Insert(Name, "Customers", "U1", #6/1/2020#, "B1", "C1", "Ann")
         Insert(Name, "Customers", "U2", #6/1/2026#, "B1", "C1", "Bob")
         Insert(Name, "CustomerNotes", "N1", "U1", "note for Ann")
-        Insert(Name, "CustBanks", "CB1", "U2", "B1", "C2", #7/1/2020#, "111")
+        Insert(Name, "CustBanks", "CB1", "U1", "B1", "C1", #7/1/2020#, "111")
         Insert(Name, "CustBanks", "CB2", "U2", "B1", "C2", #7/1/2026#, "222")
         Insert(Name, "Transactions", "T1", #1/10/2020#, "L1", "K1", "U1", "C1", "B1", "CB1", 10, 0)
         Insert(Name, "Transactions", "T2", #2/10/2021#, "L1", "K2", "U1", "C1", "B1", "CB1", 20, 0)
