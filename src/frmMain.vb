@@ -348,12 +348,13 @@ Public Class frmMain
 
                     If IsNothing(newCustomer) Then bError = True Else newCustomer.DataConnection = newData
                     newBank.DataConnection = newData
-                    newCompany.DataConnection = newData
+                    ' The company is gone from the source once an earlier run archived it.
+                    If IsNothing(newCompany) = False Then newCompany.DataConnection = newData
 
                     If bError = False Then
                         If IsNothing(newCustomer.GetCustomer(newCustomer.UID)) = True Then newCustomer.AddNew(True)
                         If IsNothing(newBank.GetBank(newBank.UID)) = True Then newBank.AddNew(True)
-                        If IsNothing(newCompany.GetCompany(newCompany.UID)) = True Then newCompany.AddNew(True)
+                        If IsNothing(newCompany) = False AndAlso IsNothing(newCompany.GetCompany(newCompany.UID)) = True Then newCompany.AddNew(True)
 
                         If IsNothing(newNotes) = False Then
                             For x As Integer = 0 To newNotes.GetUpperBound(0)
@@ -504,8 +505,9 @@ Public Class frmMain
                         If IsNothing(newLocation.GetLocation(newLocation.UID)) = True Then newLocation.AddNew(True)
                     End If
 
+                    ' A check record that could not be copied stays in the source.
                     oCheq.DataConnection = data
-                    oCheq.Delete(oCheq)
+                    If bError = False Then oCheq.Delete(oCheq)
 
                 Next
 

@@ -48,6 +48,7 @@ Module modGlobal
             mkey = RootKey.OpenSubKey(SubKey, False)
             Dim value As Object
             value = mkey.GetValue(KeyName)
+            mkey.Close()
             Return value
         Catch ex As Exception
             Return ""
@@ -175,8 +176,10 @@ Module modGlobal
             ReDim Preserve arrTableSQL(arrTableSQL.GetUpperBound(0) + 1)
             StartIndex = strText.IndexOf(strValue)
             strText = strText.Substring(StartIndex).Trim
-            ' The statement ends just before the space ahead of the first "GO" after CREATE TABLE.
+            ' The statement ends just before the space ahead of the first "GO" after CREATE TABLE,
+            ' or at the end of the text when no GO follows it.
             intLength = strText.IndexOf("GO") - 1
+            If intLength < 0 Then intLength = strText.Length
             arrTableSQL(arrTableSQL.GetUpperBound(0)) = strText.Substring(0, intLength).Trim
             strText = strText.Substring(intLength)
         End While
@@ -328,13 +331,13 @@ Module modGlobal
                                         Else
                                             FieldType = "datetime"
                                             DefaultValue = "'1900-01-01 00:00:00'"
-                                            SQLCommand = "ALTER TABLE " & SQLTableName & " CHANGE COLUMN " & FieldName & " " & FieldName & " TIMESTAMP NOT NULL DEFAULT " & DefaultValue
+                                            SQLCommand = "ALTER TABLE " & SQLTableName & " CHANGE COLUMN " & FieldName & " " & FieldName & " " & FieldType & " NOT NULL DEFAULT " & DefaultValue
 
                                         End If
                                     Else
                                         FieldType = "datetime"
                                         DefaultValue = "'1900-01-01 00:00:00'"
-                                        SQLCommand = "ALTER TABLE " & SQLTableName & " CHANGE COLUMN " & FieldName & " " & FieldName & " TIMESTAMP NOT NULL DEFAULT " & DefaultValue
+                                        SQLCommand = "ALTER TABLE " & SQLTableName & " CHANGE COLUMN " & FieldName & " " & FieldName & " " & FieldType & " NOT NULL DEFAULT " & DefaultValue
                                     End If
                                 Else
                                     If FieldType = "image" Then
@@ -378,7 +381,8 @@ Module modGlobal
         Dim i As Integer
         Dim arrIndexSQL() As String = {}
         ' For MySQL each index ends at "GO". Otherwise the text is cut before WITH, and the
-        ' filegroup is added back when the statement runs.
+        ' filegroup is added back when the statement runs. An index without WITH ends at its "GO",
+        ' and one without GO at the end of the text.
         Dim strValue As String = "CREATE NONCLUSTERED INDEX"
         strText = strText.Replace(vbCrLf, " ").Replace(vbTab, " ")
         While strText.Contains(strValue)
@@ -392,6 +396,8 @@ Module modGlobal
             Else
                 intLength = strText.IndexOf("WITH")
             End If
+            If intLength < 0 Or (strText.IndexOf("GO") > 0 And strText.IndexOf("GO") < intLength) Then intLength = strText.IndexOf("GO") - 1
+            If intLength < 0 Then intLength = strText.Length
             arrIndexSQL(arrIndexSQL.GetUpperBound(0)) = strText.Substring(0, intLength).Trim
             strText = strText.Substring(intLength)
         End While
@@ -416,16 +422,21 @@ Module modGlobal
             Dim m_reader As StreamReader = New StreamReader(SPPath)
             Dim strText As String = m_reader.ReadToEnd
             m_reader.Close()
-            ' Removes every occurrence of GO, so the whole file runs as one batch.
-            strText = strText.Replace("GO", "")
+            ' Each batch ends at a line that holds only GO and runs on its own; the script fails when
+            ' any batch fails.
+            Dim strBatches() As String = System.Text.RegularExpressions.Regex.Split(strText, "^\s*GO\s*$", System.Text.RegularExpressions.RegexOptions.Multiline)
             Dim strLines() As String = strText.Split(vbCrLf)
-            Dim wasOK As Boolean = data.ExecuteNonQuery(data.GetConnectionString, strText)
+            Dim wasOK As Boolean = True
+            For Each strBatch As String In strBatches
+                If strBatch.Trim <> "" AndAlso Not data.ExecuteNonQuery(data.GetConnectionString, strBatch) Then wasOK = False
+            Next
             If Not wasOK Then
                 Dim intDebug As String = data.LastDataError.Message
             End If
-            ' Scripts are deleted after they run, so each one runs only once on a machine. The
-            ' exception is a machine whose name contains this string.
-            If Not Environment.MachineName.Contains("BUILDPC01") Then
+            ' Scripts are deleted after they ran without an error, so each one runs only once on a
+            ' machine and a failed one runs again next time. The exception is a machine whose name
+            ' contains this string.
+            If wasOK And Not Environment.MachineName.Contains("BUILDPC01") Then
                 ' File.Delete fails on a read-only file, so its attributes are reset first.
                 IO.File.SetAttributes(SPPath, IO.FileAttributes.Normal)
                 IO.File.Delete(SPPath)
