@@ -2,7 +2,6 @@ Imports TCSecurity.TCSecurityHelper
 Imports Microsoft.Win32
 Imports TCData
 Imports TCData.TCDataHelper
-Imports TeraCash.TeraCash
 Imports System.IO
 Imports System.Data.SqlClient
 
@@ -74,7 +73,6 @@ Module modGlobal
     Public Sub VerifyDatabase(ByVal data As TCDataHelper, ByVal StartAt As String, ByVal EndAt As String)
         Try
             If IO.File.Exists(Path.Combine(CommonDataPath, "TeraCash.sql")) Then
-                Dim ConnectionString As String = data.GetConnectionString
                 Dim MySR As New System.IO.StreamReader(System.IO.File.Open(Path.Combine(CommonDataPath, "TeraCash.sql"), FileMode.Open, FileAccess.Read))
 
                 Dim strText As String = MySR.ReadToEnd
@@ -247,7 +245,7 @@ Module modGlobal
                     End Select
                     Dim wasOK As Boolean = data.ExecuteNonQuery(data.GetConnectionString, SQLCommand)
                     If Not wasOK Then
-                        Dim intDebug As String = data.LastDataError.Message
+                        Dim strDebug As String = data.LastDataError.Message
 
                     End If
                 End If
@@ -299,14 +297,14 @@ Module modGlobal
                     End Select
                     Dim wasOK As Boolean = data.ExecuteNonQuery(data.GetConnectionString, SQLCommand)
                     If Not wasOK Then
-                        Dim intDebug As String = data.LastDataError.Message
+                        Dim strDebug As String = data.LastDataError.Message
 
                     ElseIf DefaultTimeStamp <> "" Then
                         ' The time captured when NOW() was chosen replaces zero dates in existing
                         ' rows.
                         wasOK = data.ExecuteNonQuery(data.GetConnectionString, "UPDATE " & SQLTableName & " SET " & FieldName & " = '" & DefaultTimeStamp & "' WHERE " & FieldName & " = '0000-00-00 00:00:00'")
                         If Not wasOK Then
-                            Dim intDebug As String = data.LastDataError.Message
+                            Dim strDebug As String = data.LastDataError.Message
 
                         End If
                     End If
@@ -358,12 +356,12 @@ Module modGlobal
                         If DefaultValue <> "" Then
                             Dim wasOK As Boolean = data.ExecuteNonQuery(data.GetConnectionString, SQLCommand)
                             If Not wasOK Then
-                                Dim intDebug As String = data.LastDataError.Message
+                                Dim strDebug As String = data.LastDataError.Message
 
                             ElseIf DefaultTimeStamp <> "" Then
                                 wasOK = data.ExecuteNonQuery(data.GetConnectionString, "UPDATE " & SQLTableName & " SET " & FieldName & " = '" & DefaultTimeStamp & "' WHERE " & FieldName & " = '0000-00-00 00:00:00'")
                                 If Not wasOK Then
-                                    Dim intDebug As String = data.LastDataError.Message
+                                    Dim strDebug As String = data.LastDataError.Message
                                 End If
                             End If
                         End If
@@ -376,7 +374,6 @@ Module modGlobal
     End Sub
     Private Sub CreateNewIndexes(ByVal data As TCDataHelper, ByVal strText As String)
         On Error Resume Next
-        Dim ConnectionString As String = data.GetConnectionString
 
         Dim i As Integer
         Dim arrIndexSQL() As String = {}
@@ -409,7 +406,7 @@ Module modGlobal
                 wasOK = data.ExecuteNonQuery(data.GetConnectionString, arrIndexSQL(i) & " ON [PRIMARY]")
             End If
             If Not wasOK Then
-                Dim intDebug As String = data.LastDataError.Message
+                Dim strDebug As String = data.LastDataError.Message
             End If
         Next
     End Sub
@@ -425,13 +422,12 @@ Module modGlobal
             ' Each batch ends at a line that holds only GO and runs on its own; the script fails when
             ' any batch fails.
             Dim strBatches() As String = System.Text.RegularExpressions.Regex.Split(strText, "^\s*GO\s*$", System.Text.RegularExpressions.RegexOptions.Multiline)
-            Dim strLines() As String = strText.Split(vbCrLf)
             Dim wasOK As Boolean = True
             For Each strBatch As String In strBatches
                 If strBatch.Trim <> "" AndAlso Not data.ExecuteNonQuery(data.GetConnectionString, strBatch) Then wasOK = False
             Next
             If Not wasOK Then
-                Dim intDebug As String = data.LastDataError.Message
+                Dim strDebug As String = data.LastDataError.Message
             End If
             ' Scripts are deleted after they ran without an error, so each one runs only once on a
             ' machine and a failed one runs again next time. The exception is a machine whose name
