@@ -69,7 +69,7 @@ Public Class frmDataConnect
 
             ' A non-numeric value throws and is reported by the catch below. An unmatched number
             ' leaves the designer default, SQL v2000.
-            Select Case CInt(GetConfig("DatabaseVersion", "1"))
+            Select Case CInt(GetConfig("DatabaseVersion", CStr(eDataBaseType.SQLServer2000)))
                 Case eDataBaseType.SQLServer2000
                     optDBv2000.Checked = True
                 Case eDataBaseType.SQLServer2008

@@ -145,8 +145,7 @@ Public Class frmMain
             Dim newData As New TCDataHelper, bStatus As Boolean
             newData.LoginInfo = GetDataLogin()
             Dim sSQL As String = "", sTable As String = ""
-            Dim bCompact As Boolean = False
-            Dim ds As New System.Data.DataSet
+            Dim ds As System.Data.DataSet = Nothing
 
             VerifyDatabase(newData)
 
@@ -160,7 +159,7 @@ Public Class frmMain
             ' records dated on that day stay in the source.
             If chkTransactions.Checked = True Then
                 ' ARCHIVE TRANSACTIONS TABLE
-                sSQL = "SELECT * FROM Transactions WHERE TransDate < '" & CDate(dtArchiveDate.Value).ToShortDateString & " 00:00:00 AM' " & _
+                sSQL = "SELECT * FROM Transactions WHERE TransDate < '" & dtArchiveDate.Value.ToShortDateString & " 00:00:00 AM' " & _
                         "ORDER BY TransDate ASC"
                 sTable = "Transaction"
                 ds = data.ExecuteDataset(data.GetConnectionString, sSQL)
@@ -191,7 +190,7 @@ Public Class frmMain
                     Dim oTrans As New TeraCashAPI.Transaction(data)
                     Dim newTransaction As Transaction = Nothing
                     Dim oNewLoc As New Location(data)
-                    Dim newLocation As New Location
+                    Dim newLocation As Location = Nothing
                     Dim newCheck As Check = Nothing
                     Dim newCustomer As Customer = Nothing
                     Dim newCompany As Company = Nothing
@@ -598,7 +597,7 @@ Public Class frmMain
             If IsNothing(c.Tag) = False Then
                 ' A Tag with fewer than three parts fails at the sResults(2) lookup. The Catch
                 ' below then shows the error.
-                Dim sResults() As String = c.Tag.ToString.Split(CChar(","))
+                Dim sResults() As String = c.Tag.ToString.Split(","c)
                 For Each cntrl In GroupBox1.Controls
                     ' The label is found by name among GroupBox1's controls, so it has to stay
                     ' inside that group box.
@@ -609,7 +608,7 @@ Public Class frmMain
                 Next
                 If c.Checked = True Then
                     ' Update Record Count
-                    ds = data.ExecuteDataset(data.GetConnectionString, "SELECT COUNT(*) FROM " & sResults(0) & " WHERE " & sResults(1) & " < '" & CDate(dtArchiveDate.Value).ToShortDateString() & " 00:00:00 AM'")
+                    ds = data.ExecuteDataset(data.GetConnectionString, "SELECT COUNT(*) FROM " & sResults(0) & " WHERE " & sResults(1) & " < '" & dtArchiveDate.Value.ToShortDateString() & " 00:00:00 AM'")
                     lbl.Text = CInt(ds.Tables(0).Rows(0).Item(0)).ToString("#,##0") & " Record(s) Selected"
                 Else
                     ' An unchecked table shows zero without querying, matching the fact that Start

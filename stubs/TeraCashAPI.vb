@@ -151,10 +151,6 @@ Namespace TeraCashAPI
     Public Class Location
         Inherits TableRecord
 
-        Public Sub New()
-            Me.New(Nothing)
-        End Sub
-
         Public Sub New(ByVal Data As TCDataHelper)
             MyBase.New("Locations", "UID", Data)
         End Sub
