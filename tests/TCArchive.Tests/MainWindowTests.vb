@@ -1,6 +1,6 @@
 Imports TCArchive
 
-' Jobs 3 to 8: the main window's Connect, Create Database, record counts, Start, Cancel and Close,
+' The main window's Connect, Create Database, record counts, Start, Cancel and Close,
 ' on a source made for each test.
 Public Class MainWindowTests
 

@@ -1,7 +1,7 @@
 Imports Microsoft.Win32
 Imports TCArchive
 
-' Jobs 1 and 2: the program starts with the Database Connection dialog, filled from the saved
+' The program starts with the Database Connection dialog, filled from the saved
 ' configuration, and opens the main window once the source connects.
 Public Class StartTests
 
